@@ -30,7 +30,7 @@ Public Class frmLicCliPrt
 
     Private Sub txtPort_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtPort.KeyPress
         ' ChrW(8) is Backspace, let through so the user can still delete.
-        If Char.IsNumber(e.KeyChar) Or e.KeyChar = ChrW(8) Or e.KeyChar = "."c Then
+        If Char.IsNumber(e.KeyChar) Or e.KeyChar = ChrW(8) Then
             e.Handled = False
         Else
             e.Handled = True
