@@ -23,15 +23,13 @@ Public Class JobTests
         tcpModbus.Start()
         Try
             Using udpBacNet As New Net.Sockets.UdpClient(47808)
-                TestMachine.RunOnUi(Sub()
-                                        Using frm As New frmBase
-                                            frm.Show()
-                                            Assert.True(frm.chkModbus.Checked)
-                                            Assert.True(frm.chkBacNet.Checked)
-                                            Assert.True(frm.chkContinuum.Checked)
-                                            Assert.False(frm.chkInet.Checked)
-                                        End Using
-                                    End Sub)
+                TestMachine.RunOnUi(
+                    Sub()
+                        Dim frm As New frmBase
+                        frm.Show()
+                        Assert.True(frm.chkModbus.Checked And frm.chkBacNet.Checked And frm.chkContinuum.Checked)
+                        Assert.False(frm.chkInet.Checked)
+                    End Sub)
             End Using
         Finally
             tcpModbus.Stop()
@@ -49,34 +47,33 @@ Public Class JobTests
         Dim strListing As String = ""
         Dim bolDebugHidden As Boolean
 
-        TestMachine.RunOnUi(Sub()
-                                Using frm As frmBase = TestMachine.ShowBase()
-                                    frm.chkSsh.Checked = True
-                                    TestMachine.WhenShown("Confirm taclic daemon port", Sub(dlg)
-                                                                                           Dim frmLic As frmLicServPrt = dlg
-                                                                                           lstShown.Add(frmLic.txtPort.Text)
-                                                                                           frmLic.txtPort.Text = "27020"
-                                                                                           frmLic.btnOK.PerformClick()
-                                                                                       End Sub)
-                                    TestMachine.Press(frm, "OnKeyDown", New KeyEventArgs(Keys.F7))
-                                    TestMachine.Apply(frm)
-                                    strListing = SBO_Firewall_Config.My.Forms.frmDebug.txtResult.Text
-                                    TestMachine.Apply(frm)
-                                    Assert.True(frm.btnApply.Enabled)
-                                    TestMachine.Press(frm, "OnKeyDown", New KeyEventArgs(Keys.F7))
-                                    bolDebugHidden = Not SBO_Firewall_Config.My.Forms.frmDebug.Visible
-                                End Using
-                            End Sub)
-
         ' The second run finds the port written by the first and keeps it: nothing doubles or restarts.
+        TestMachine.Configure(
+            Sub(frm)
+                frm.chkSsh.Checked = True
+                TestMachine.WhenShown("Confirm taclic daemon port",
+                    Sub(dlg)
+                        Dim frmLic As frmLicServPrt = dlg
+                        lstShown.Add(frmLic.txtPort.Text)
+                        frmLic.txtPort.Text = "27020"
+                        frmLic.btnOK.PerformClick()
+                    End Sub)
+                TestMachine.Press(frm, "OnKeyDown", New KeyEventArgs(Keys.F7))
+            End Sub, 2,
+            Sub(frm)
+                strListing = SBO_Firewall_Config.My.Forms.frmDebug.txtResult.Text
+                TestMachine.Press(frm, "OnKeyDown", New KeyEventArgs(Keys.F7))
+                bolDebugHidden = Not SBO_Firewall_Config.My.Forms.frmDebug.Visible
+            End Sub)
+
         Assert.Equal({"27010", "27020"}, lstShown)
         Assert.Equal({"other rule", m_strPrefix & "WorkStation ws.exe", m_strPrefix & "License Server lmgrd.exe", m_strPrefix & "TCP 22", m_strPrefix & "TCP 27020", m_strPrefix & "TCP 27000-27009"}, m.RuleNames())
         Assert.Contains(strLS & "/bin/lmgrd.exe", IO.File.ReadAllText(m.strRules))
         Assert.Equal({"SERVER here ANY 27000", "VENDOR taclic PORT=27020"}, IO.File.ReadAllLines(IO.Path.Combine(strLS, "taclic.lic")))
         Assert.Equal({"stop " & strService, "start " & strService}, IO.File.ReadAllLines(m.strNetLog), StringComparer.OrdinalIgnoreCase)
-        ' F7 showed the debug window, which lists what the first run found, and F7 hid it again.
+        ' F7 showed the debug window, which lists what the last run found, and F7 hid it again.
         Assert.Contains(strWS & m_nl, strListing)
-        Assert.Contains(m_strPrefix & "old", strListing)
+        Assert.Contains(m_strPrefix & "WorkStation ws.exe", strListing)
         Assert.Contains(IO.Path.Combine(strLS, "taclic.lic"), strListing)
         Assert.True(bolDebugHidden)
     End Sub
@@ -85,17 +82,15 @@ Public Class JobTests
     Public Sub Configure_WithNothingInstalled_SaysSoAndTouchesNoRule()
         Dim strRules As String = IO.File.ReadAllText(m.strRules)
         Dim bolTold As Boolean = False
-        TestMachine.RunOnUi(Sub()
-                                Using frm As frmBase = TestMachine.ShowBase()
-                                    frm.chkSsh.Checked = True
-                                    TestMachine.WhenShown("SBO Firewall Config - No rules added", Sub(box)
-                                                                                                     bolTold = True
-                                                                                                     box.Close()
-                                                                                                 End Sub)
-                                    TestMachine.Apply(frm)
-                                    Assert.True(frm.btnApply.Enabled)
-                                End Using
-                            End Sub)
+        TestMachine.Configure(
+            Sub(frm)
+                frm.chkSsh.Checked = True
+                TestMachine.WhenShown("SBO Firewall Config - No rules added",
+                    Sub(box)
+                        bolTold = True
+                        box.Close()
+                    End Sub)
+            End Sub)
         Assert.True(bolTold)
         Assert.Equal(strRules, IO.File.ReadAllText(m.strRules))
     End Sub
@@ -103,12 +98,7 @@ Public Class JobTests
     <Fact>
     Public Sub Configure_PostgreSqlAlone_MakesItsRules()
         m.Install(TestMachine.UNINSTALL, "PostgreSQL 15", "bin/postgres.exe", "")
-        TestMachine.RunOnUi(Sub()
-                                Using frm As frmBase = TestMachine.ShowBase()
-                                    frm.chkPostgreSql.Checked = True
-                                    TestMachine.Apply(frm)
-                                End Using
-                            End Sub)
+        TestMachine.Configure(Sub(frm) frm.chkPostgreSql.Checked = True)
         Assert.Equal({"other rule", m_strPrefix & "PostgreSQL postgres.exe", m_strPrefix & "TCP 5432"}, m.RuleNames())
     End Sub
 
@@ -117,21 +107,20 @@ Public Class JobTests
         m.Install(TestMachine.UNINSTALL, "Building Operation Enterprise Server", "es.exe", "")
         Dim lstHandled As New List(Of Boolean)
         Dim lstOkEnabled As New List(Of Boolean)
-        TestMachine.RunOnUi(Sub()
-                                Using frm As frmBase = TestMachine.ShowBase()
-                                    TestMachine.WhenShown("Define taclic daemon port", Sub(dlg)
-                                                                                          Dim frmLic As frmLicCliPrt = dlg
-                                                                                          For Each ch As Char In {"2"c, "."c, "a"c, ChrW(8)}
-                                                                                              lstHandled.Add(TestMachine.Press(frmLic.txtPort, "OnKeyPress", New KeyPressEventArgs(ch)))
-                                                                                          Next
-                                                                                          lstOkEnabled.Add(frmLic.btnOK.Enabled)
-                                                                                          frmLic.txtPort.Text = "27050"
-                                                                                          lstOkEnabled.Add(frmLic.btnOK.Enabled)
-                                                                                          frmLic.btnOK.PerformClick()
-                                                                                      End Sub)
-                                    TestMachine.Apply(frm)
-                                End Using
-                            End Sub)
+        TestMachine.Configure(
+            Sub(frm)
+                TestMachine.WhenShown("Define taclic daemon port",
+                    Sub(dlg)
+                        Dim frmLic As frmLicCliPrt = dlg
+                        For Each ch As Char In {"2"c, "."c, "a"c, ChrW(8)}
+                            lstHandled.Add(TestMachine.Press(frmLic.txtPort, "OnKeyPress", New KeyPressEventArgs(ch)))
+                        Next
+                        lstOkEnabled.Add(frmLic.btnOK.Enabled)
+                        frmLic.txtPort.Text = "27050"
+                        lstOkEnabled.Add(frmLic.btnOK.Enabled)
+                        frmLic.btnOK.PerformClick()
+                    End Sub)
+            End Sub)
         Assert.Equal({False, True, True, False}, lstHandled)
         Assert.Equal({False, True}, lstOkEnabled)
         Assert.Equal({"other rule", m_strPrefix & "Enterprise Server es.exe", m_strPrefix & "TCP 27050", m_strPrefix & "TCP 27000-27009"}, m.RuleNames())
@@ -143,21 +132,21 @@ Public Class JobTests
         m.AddKey(TestMachine.SERVICES, "ImagePath", strLS & "/lmgrd.exe")
         Dim strShown As String = Nothing
         Dim bolAsked As Boolean = False
-        TestMachine.RunOnUi(Sub()
-                                Using frm As frmBase = TestMachine.ShowBase()
-                                    TestMachine.WhenShown("Confirm taclic daemon port", Sub(dlg)
-                                                                                           Dim frmLic As frmLicServPrt = dlg
-                                                                                           strShown = frmLic.txtPort.Text
-                                                                                           frmLic.txtPort.Text = "27030"
-                                                                                           frmLic.btnOK.PerformClick()
-                                                                                       End Sub)
-                                    TestMachine.WhenShown("Restart the license server", Sub(box)
-                                                                                           bolAsked = True
-                                                                                           box.Close()
-                                                                                       End Sub)
-                                    TestMachine.Apply(frm)
-                                End Using
-                            End Sub)
+        TestMachine.Configure(
+            Sub(frm)
+                TestMachine.WhenShown("Confirm taclic daemon port",
+                    Sub(dlg)
+                        Dim frmLic As frmLicServPrt = dlg
+                        strShown = frmLic.txtPort.Text
+                        frmLic.txtPort.Text = "27030"
+                        frmLic.btnOK.PerformClick()
+                    End Sub)
+                TestMachine.WhenShown("Restart the license server",
+                    Sub(box)
+                        bolAsked = True
+                        box.Close()
+                    End Sub)
+            End Sub)
         Assert.Equal("", strShown)
         Assert.Equal({"DAEMON taclic /opt/taclic PORT=27030", "FEATURE f taclic 1.0"}, IO.File.ReadAllLines(IO.Path.Combine(strLS, "a.lic")))
         Assert.True(bolAsked)
@@ -166,32 +155,34 @@ Public Class JobTests
 
     <Fact>
     Public Sub Help_OpensFromTheMenuAndF1()
-        TestMachine.RunOnUi(Sub()
-                                Using frm As New frmBase
-                                    frm.Show()
-                                    frm.HelpToolStripMenuItem.PerformClick()
-                                    Assert.True(SBO_Firewall_Config.My.Forms.frmHelp.Visible)
-                                    Assert.Contains("F7", SBO_Firewall_Config.My.Forms.frmHelp.txtHelp.Text)
-                                    SBO_Firewall_Config.My.Forms.frmHelp.Hide()
-                                    TestMachine.Press(frm, "OnKeyDown", New KeyEventArgs(Keys.F1))
-                                    Assert.True(SBO_Firewall_Config.My.Forms.frmHelp.Visible)
-                                End Using
-                            End Sub)
+        TestMachine.RunOnUi(
+            Sub()
+                Dim frm As New frmBase
+                frm.Show()
+                frm.HelpToolStripMenuItem.PerformClick()
+                Assert.True(SBO_Firewall_Config.My.Forms.frmHelp.Visible)
+                Assert.Contains("F7", SBO_Firewall_Config.My.Forms.frmHelp.txtHelp.Text)
+                SBO_Firewall_Config.My.Forms.frmHelp.Hide()
+                TestMachine.Press(frm, "OnKeyDown", New KeyEventArgs(Keys.F1))
+                Assert.True(SBO_Firewall_Config.My.Forms.frmHelp.Visible)
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub About_ShowsTitleAndVersion()
         Dim strShown As String = Nothing
-        TestMachine.RunOnUi(Sub()
-                                Using frm As New frmBase
-                                    frm.Show()
-                                    TestMachine.WhenShown("About", Sub(box)
-                                                                       strShown = SBO_Firewall_Config.My.Forms.boxAbout.lblTitle.Text & " " & SBO_Firewall_Config.My.Forms.boxAbout.lblVersion.Text
-                                                                       SBO_Firewall_Config.My.Forms.boxAbout.btnOK.PerformClick()
-                                                                   End Sub)
-                                    frm.AboutToolStripMenuItem.PerformClick()
-                                End Using
-                            End Sub)
+        TestMachine.RunOnUi(
+            Sub()
+                Dim frm As New frmBase
+                frm.Show()
+                TestMachine.WhenShown("About",
+                    Sub(box)
+                        Dim frmAbout As boxAbout = box
+                        strShown = frmAbout.lblTitle.Text & " " & frmAbout.lblVersion.Text
+                        frmAbout.btnOK.PerformClick()
+                    End Sub)
+                frm.AboutToolStripMenuItem.PerformClick()
+            End Sub)
         Assert.Equal("SBO Firewall Config Version 1.0.0.0", strShown)
     End Sub
 

@@ -42,13 +42,12 @@ Public Class TestMachine
     ''' <summary>Makes a key of a new name under strKey with the values (name, value); returns its name.</summary>
     Public Function AddKey(strKey As String, ParamArray strValues() As String) As String
         Dim strName As String = "SBOFWTest" & Guid.NewGuid().ToString("N")
-        strKey &= strName
-        Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(strKey)
+        m_lstKeys.Add(strKey & strName)
+        Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(strKey & strName)
             For i As Integer = 0 To strValues.Length - 1 Step 2
                 regKey.SetValue(strValues(i), strValues(i + 1))
             Next
         End Using
-        m_lstKeys.Add(strKey)
         Return strName
     End Function
 
@@ -67,73 +66,58 @@ Public Class TestMachine
     ' Mono's WindowsFormsSynchronizationContext posts to the thread that first used it, so every
     ' test's windows live on one UI thread for the whole run.
     Private Shared s_queUi As New Concurrent.BlockingCollection(Of Action)
+    Private Shared s_lstTimers As New List(Of Windows.Forms.Timer)
 
     Shared Sub New()
-        Dim thr As New Thread(Sub()
-                                  SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-                                  For Each act As Action In s_queUi.GetConsumingEnumerable()
-                                      act()
-                                  Next
-                              End Sub)
+        Dim thr As New Thread(
+            Sub()
+                SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                For Each act As Action In s_queUi.GetConsumingEnumerable()
+                    act()
+                Next
+            End Sub)
         thr.IsBackground = True
-        thr.SetApartmentState(ApartmentState.STA)
         thr.Start()
     End Sub
 
     ''' <summary>
-    ''' Runs act on the UI thread, closes the windows it left open, so that each test starts with new
-    ''' default forms, and rethrows what it threw.
+    ''' Runs act on the UI thread, closes the windows and timers it left, so that each test starts with
+    ''' new default forms, and rethrows what it threw.
     ''' </summary>
     Public Shared Sub RunOnUi(act As Action)
         Dim excUi As Exception = Nothing
         Using evtDone As New ManualResetEvent(False)
-            s_queUi.Add(Sub()
-                            Try
-                                act()
-                            Catch ex As Exception
-                                excUi = ex
-                            Finally
-                                For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                    frm.Close()
-                                Next
-                                evtDone.Set()
-                            End Try
-                        End Sub)
+            s_queUi.Add(
+                Sub()
+                    Try
+                        act()
+                    Catch ex As Exception
+                        excUi = ex
+                    End Try
+                    For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                        frm.Close()
+                    Next
+                    s_lstTimers.ForEach(Sub(tmr) tmr.Dispose())
+                    s_lstTimers.Clear()
+                    evtDone.Set()
+                End Sub)
             evtDone.WaitOne()
         End Using
         If excUi IsNot Nothing Then Throw New Exception("On the UI thread: " & excUi.Message, excUi)
     End Sub
 
-    Public Shared Sub PumpUntil(cond As Func(Of Boolean))
-        Dim swWait As Stopwatch = Stopwatch.StartNew()
-        While Not cond()
-            If swWait.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException(String.Join("|", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Text & ":" & f.Visible)))
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
-    End Sub
-
     ''' <summary>Whenever a form captioned strText is shown, even modally, act is called with it.</summary>
-    Public Shared Function WhenShown(strText As String, act As Action(Of Form)) As Windows.Forms.Timer
+    Public Shared Sub WhenShown(strText As String, act As Action(Of Form))
         Dim tmr As New Windows.Forms.Timer With {.Interval = 50}
-        AddHandler tmr.Tick, Sub()
-                                 For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                     If frm.Visible And frm.Text = strText Then act(frm)
-                                 Next
-                             End Sub
+        s_lstTimers.Add(tmr)
+        AddHandler tmr.Tick,
+            Sub()
+                For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                    If frm.Visible And frm.Text = strText Then act(frm)
+                Next
+            End Sub
         tmr.Start()
-        Return tmr
-    End Function
-
-    ''' <summary>Shows a new main window with every option unticked, whatever its load found here.</summary>
-    Public Shared Function ShowBase() As frmBase
-        Dim frm As New frmBase
-        frm.Show()
-        For Each chk As CheckBox In frm.GroupBox1.Controls.OfType(Of CheckBox)()
-            chk.Checked = False
-        Next
-        Return frm
-    End Function
+    End Sub
 
     ''' <summary>Raises a key event on ctl as a key press does; returns the event's Handled.</summary>
     Public Shared Function Press(ctl As Control, strMethod As String, evt As Object) As Boolean
@@ -141,10 +125,33 @@ Public Class TestMachine
         Return evt.Handled
     End Function
 
-    ''' <summary>Clicks "Configure Firewall Exceptions" and waits for "Done".</summary>
-    Public Shared Sub Apply(frm As frmBase)
-        frm.btnApply.PerformClick()
-        PumpUntil(Function() frm.lblStatus.Text = "Done")
+    ''' <summary>
+    ''' On the UI thread: a new main window with every option unticked, whatever its load found here,
+    ''' is set up by setup; then "Configure Firewall Exceptions" is clicked and "Done" awaited intRuns
+    ''' times, and the window handed to after.
+    ''' </summary>
+    Public Shared Sub Configure(setup As Action(Of frmBase), Optional intRuns As Integer = 1, Optional after As Action(Of frmBase) = Nothing)
+        RunOnUi(
+            Sub()
+                Using frm As New frmBase
+                    frm.Show()
+                    For Each chk As CheckBox In frm.GroupBox1.Controls.OfType(Of CheckBox)()
+                        chk.Checked = False
+                    Next
+                    setup(frm)
+                    For i As Integer = 1 To intRuns
+                        frm.btnApply.PerformClick()
+                        Dim swWait As Stopwatch = Stopwatch.StartNew()
+                        While frm.lblStatus.Text <> "Done"
+                            If swWait.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException()
+                            Application.DoEvents()
+                            Thread.Sleep(10)
+                        End While
+                    Next
+                    Assert.True(frm.btnApply.Enabled)
+                    If after IsNot Nothing Then after(frm)
+                End Using
+            End Sub)
     End Sub
 
 End Class
