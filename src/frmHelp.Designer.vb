@@ -22,20 +22,18 @@ Partial Class frmHelp
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.txtHelp = New System.Windows.Forms.TextBox()
+        Me.lblHelp = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
-        'txtHelp
+        'lblHelp
         '
-        Me.txtHelp.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.txtHelp.Location = New System.Drawing.Point(0, 0)
-        Me.txtHelp.Multiline = True
-        Me.txtHelp.Name = "txtHelp"
-        Me.txtHelp.ReadOnly = True
-        Me.txtHelp.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.txtHelp.Size = New System.Drawing.Size(424, 301)
-        Me.txtHelp.TabIndex = 0
-        Me.txtHelp.Text = "SBO Firewall Config adds the Windows Firewall exceptions that the installed building-automation components need." & vbCrLf & vbCrLf & _
+        Me.lblHelp.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblHelp.Location = New System.Drawing.Point(0, 0)
+        Me.lblHelp.Name = "lblHelp"
+        Me.lblHelp.Padding = New System.Windows.Forms.Padding(6)
+        Me.lblHelp.Size = New System.Drawing.Size(424, 301)
+        Me.lblHelp.TabIndex = 0
+        Me.lblHelp.Text = "SBO Firewall Config adds the Windows Firewall exceptions that the installed building-automation components need." & vbCrLf & vbCrLf & _
             "Configure Firewall Exceptions finds the installed WorkStation, Enterprise Central, Enterprise Server, Project Configuration Server and License Server, " & _
             "removes the rules this program made before (their names start with ###SBO_AutoConfig###) and adds an inbound rule for each of their programs " & _
             "and for each port of the ticked options." & vbCrLf & vbCrLf & _
@@ -50,7 +48,7 @@ Partial Class frmHelp
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(424, 301)
-        Me.Controls.Add(Me.txtHelp)
+        Me.Controls.Add(Me.lblHelp)
         Me.Name = "frmHelp"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "SBO Firewall Config - Help"
@@ -58,5 +56,5 @@ Partial Class frmHelp
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents txtHelp As System.Windows.Forms.TextBox
+    Friend WithEvents lblHelp As System.Windows.Forms.Label
 End Class

@@ -161,7 +161,7 @@ Public Class JobTests
                 frm.Show()
                 frm.HelpToolStripMenuItem.PerformClick()
                 Assert.True(SBO_Firewall_Config.My.Forms.frmHelp.Visible)
-                Assert.Contains("F7", SBO_Firewall_Config.My.Forms.frmHelp.txtHelp.Text)
+                Assert.Contains("F7", SBO_Firewall_Config.My.Forms.frmHelp.lblHelp.Text)
                 SBO_Firewall_Config.My.Forms.frmHelp.Hide()
                 TestMachine.Press(frm, "OnKeyDown", New KeyEventArgs(Keys.F1))
                 Assert.True(SBO_Firewall_Config.My.Forms.frmHelp.Visible)
