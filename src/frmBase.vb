@@ -98,7 +98,14 @@ Public Class frmBase
     ''' </summary>
     Private Sub bgWorkPrep_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorkPrep.RunWorkerCompleted
 
-        If m_bolAnyPrgInstalled = True Then
+        If e.Error IsNot Nothing Then
+
+            ' What was found is incomplete, so no rule is deleted or created.
+            MessageBox.Show(e.Error.Message & m_nl & m_nl & "No exceptions added to the firewall", "SBO Firewall Config - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            EnblDsablGUI(True)
+            lblStatus.Text = "Failed"
+
+        ElseIf m_bolAnyPrgInstalled = True Then
 
             If m_bolLicServInstalled = True Then
                 frmLicServPrt.ShowDialog()
@@ -138,12 +145,14 @@ Public Class frmBase
 
     Private Sub bgWork_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWork.RunWorkerCompleted
 
-        If m_bolDaemonNotStatic = True Then
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message & m_nl & m_nl & "The firewall may be only partly configured", "SBO Firewall Config - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ElseIf m_bolDaemonNotStatic = True Then
             MessageBox.Show("taclic daemon port has been configured" & m_nl & m_nl & "Please restart the license server", "Restart the license server", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
 
         EnblDsablGUI(True)
-        lblStatus.Text = "Done"
+        lblStatus.Text = If(e.Error Is Nothing, "Done", "Failed")
 
     End Sub
 

@@ -96,6 +96,37 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Configure_WhenItFails_SaysSoAndNotDone()
+        Dim strLS As String = m.Install(TestMachine.UNINSTALL, "Building Operation License Server", "lmgrd.exe", "", "a.lic", "VENDOR taclic PORT=27010" & vbLf)
+        Dim strRules As String = IO.File.ReadAllText(m.strRules)
+        Dim lstSeen As New List(Of String)
+        Dim setup As Action(Of frmBase) =
+            Sub(frm)
+                TestMachine.WhenShown("SBO Firewall Config - Error",
+                    Sub(box)
+                        lstSeen.Add("error")
+                        box.Close()
+                    End Sub)
+                ' The license file goes while the port is asked for, so writing the new port fails.
+                TestMachine.WhenShown("Confirm taclic daemon port",
+                    Sub(dlg)
+                        IO.File.Delete(IO.Path.Combine(strLS, "a.lic"))
+                        CType(dlg, frmLicServPrt).txtPort.Text = "27020"
+                        CType(dlg, frmLicServPrt).btnOK.PerformClick()
+                    End Sub)
+            End Sub
+        Dim after As Action(Of frmBase) = Sub(frm) lstSeen.Add(frm.lblStatus.Text)
+
+        ' A license file that can't be read stops the preparation, and no rule is touched.
+        Process.Start("ln", "-s missing.lic " & IO.Path.Combine(strLS, "b.lic")).WaitForExit()
+        TestMachine.Configure(setup, 1, after)
+        Assert.Equal(strRules, IO.File.ReadAllText(m.strRules))
+        IO.File.Delete(IO.Path.Combine(strLS, "b.lic"))
+        TestMachine.Configure(setup, 1, after)
+        Assert.Equal({"error", "Failed", "error", "Failed"}, lstSeen)
+    End Sub
+
+    <Fact>
     Public Sub Configure_PostgreSqlAlone_MakesItsRules()
         m.Install(TestMachine.UNINSTALL, "PostgreSQL 15", "bin/postgres.exe", "")
         TestMachine.Configure(Sub(frm) frm.chkPostgreSql.Checked = True)

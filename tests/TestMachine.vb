@@ -127,7 +127,7 @@ Public Class TestMachine
 
     ''' <summary>
     ''' On the UI thread: a new main window with every option unticked, whatever its load found here,
-    ''' is set up by setup; then "Configure Firewall Exceptions" is clicked and "Done" awaited intRuns
+    ''' is set up by setup; then "Configure Firewall Exceptions" is clicked and the end of its work awaited intRuns
     ''' times, and the window handed to after.
     ''' </summary>
     Public Shared Sub Configure(setup As Action(Of frmBase), Optional intRuns As Integer = 1, Optional after As Action(Of frmBase) = Nothing)
@@ -142,7 +142,7 @@ Public Class TestMachine
                     For i As Integer = 1 To intRuns
                         frm.btnApply.PerformClick()
                         Dim swWait As Stopwatch = Stopwatch.StartNew()
-                        While frm.lblStatus.Text <> "Done"
+                        While frm.lblStatus.Text = "Working"
                             If swWait.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException()
                             Application.DoEvents()
                             Thread.Sleep(10)
