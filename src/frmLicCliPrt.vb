@@ -29,8 +29,8 @@ Public Class frmLicCliPrt
     End Sub
 
     Private Sub txtPort_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtPort.KeyPress
-        ' ChrW(8) is Backspace, let through so the user can still delete.
-        If Char.IsNumber(e.KeyChar) Or e.KeyChar = ChrW(8) Then
+        ' Backspace is let through so the user can still delete.
+        If Char.IsNumber(e.KeyChar) Or e.KeyChar = ControlChars.Back Then
             e.Handled = False
         Else
             e.Handled = True

@@ -10,8 +10,8 @@ Public Class frmLicServPrt
     End Sub
 
     Private Sub txtPort_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtPort.KeyPress
-        ' ChrW(8) is Backspace, let through so the user can still delete.
-        e.Handled = Not (Char.IsNumber(e.KeyChar) Or e.KeyChar = ChrW(8))
+        ' Backspace is let through so the user can still delete.
+        e.Handled = Not (Char.IsNumber(e.KeyChar) Or e.KeyChar = ControlChars.Back)
     End Sub
 
     Private Sub txtPort_TextChanged(sender As Object, e As System.EventArgs) Handles txtPort.TextChanged
